@@ -26,6 +26,7 @@ Partial Class LR_ResultEntryBillwiseHome
             txtTdate.Value = Date.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
             LoadClinic()
             FillcmbWiseSelection()
+            FillCancelReason()
             _genFn.CheckSession()
             Session("LbCode") = objBLL.GetLabOutLet(Session("HoCode").ToString.Trim()).Trim()
             Session("OutletCode") = Session("LbCode")
@@ -115,7 +116,7 @@ Partial Class LR_ResultEntryBillwiseHome
             hdnNSCode.Value = Session("PgCode")
         End If
         If dtPgParam.Rows.Count > 0 Then
-            strUL = "<ul><span style=""line-height: 10px;margin-top: -10px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 14px;height: 14px;margin-right: 6px;margin-top:19px;'>"
+            strUL = "<ul><span style=""line-height: 10px;margin-top: -10px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 14px;height: 14px;margin-right: 6px;margin-top:19px;'>"
 
             For Each dr As DataRow In dtPgParam.Select("", "PGC_DESC")
                 If hdnNSCode.Value <> "" Then
@@ -242,7 +243,7 @@ Partial Class LR_ResultEntryBillwiseHome
 
                         Dim outsideTest As String = ""
                         If row("TSC_TESTOUTSIDE") = "Y" Then
-                            outsideTest = "<img src='../LabResult/Img/OutSideTest.png' id='outSideTest' style='float:right;' /> <div id='Dialogdiv'  style='position: absolute; z-index: 1; padding: 0.3em; left: 851px; float: right; height: 86px; width: 11%; border: 2px solid rgb(255, 170, 127); display: none; background: rgb(255, 255, 255);'><label id='lblRemarkText'></label></div>"
+                            outsideTest = "<img src='../LabResult/img/OutSideTest.png' id='outSideTest' style='float:right;' /> <div id='Dialogdiv'  style='position: absolute; z-index: 1; padding: 0.3em; left: 851px; float: right; height: 86px; width: 11%; border: 2px solid rgb(255, 170, 127); display: none; background: rgb(255, 255, 255);'><label id='lblRemarkText'></label></div>"
                         End If
                         Dim testDate = ""
                         If Not IsDBNull(row("BMD_COLL")) Then
@@ -267,7 +268,7 @@ Partial Class LR_ResultEntryBillwiseHome
                         If pdcdesc.Trim.Length > 50 Then
                             pdcdesc = Left(pdcdesc, 50).Trim & "..."
                         End If
-                        strResult.Append("<td title='" & pdcdesctitle & "'>" & pdcdesc & "</td>")
+                        strResult.Append("<td title='" & pdcdesctitle & "'>" & pdcdesc & outsideTest & "</td>")
                         Dim pdc_reptype As String = ""
                         Dim val As String = ""
                         If Not IsDBNull(row("PDC_REPTYPE")) Then
