@@ -10,6 +10,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class labresult_resultentrybillwisehome_aspx
         Inherits Global.LR_ResultEntryBillwiseHome
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These shared fields are filled by the first instance and then reused by every later
@@ -78,9 +79,9 @@ Namespace ASP
         ''' </summary>
         Private Sub __RenderContent1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             ' The resource ranges are contiguous: each offset is the previous offset plus its
-            ' length. For example 0 + 34177 gives 34177 at the next call, and 34177 + 90303 gives
-            ' 124480, which is used further down. Changing one length shifts every later offset.
-            Me.WriteUTF8ResourceString(__w, 0, 34177, True)
+            ' length. For example 0 + 2481 gives 2481 at the next call, and 2481 + 1775 gives
+            ' 4256, which is used further down. Changing one length shifts every later offset.
+            Me.WriteUTF8ResourceString(__w, 0, 2481, True)
             ' DateTime.Today is the server's local date. MMM uses the current thread culture's
             ' month abbreviations, so the text depends on the culture set in InitializeCulture.
             __w.Write(DateTime.Today.ToString("dd MMM yyyy"))
@@ -91,9 +92,9 @@ Namespace ASP
             ' In a custom format, "/" is replaced by the culture's date separator. A culture using
             ' "-" or "." would write that instead of a slash.
             __w.Write(DateTime.Today.ToString("dd/MM/yyyy"))
-            ' Starts at 34177, where the first chunk ended, and runs 90303 characters up to offset
-            ' 124480.
-            Me.WriteUTF8ResourceString(__w, 34177, 90303, True)
+            ' Starts at 2481, where the first chunk ended, and runs 1775 characters up to offset
+            ' 4256.
+            Me.WriteUTF8ResourceString(__w, 2481, 1775, True)
         End Sub
 
         ''' <summary>
@@ -467,9 +468,9 @@ Namespace ASP
             Dim processSearch As HtmlInputButton
             Dim nsCode As HtmlInputHidden
             Dim parser As IParserAccessor = ctrl
-            ' Offset 124480, 739 characters long, ending at 125219 where the next range starts.
+            ' Offset 4256, 174 characters long, ending at 4430 where the next range starts.
             ' This resource text opens a span that the literal after hdnNSCode closes.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(124480, 739, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4256, 174, True))
             nurseStationSel = Me.__BuildControldivNurseStationSel()
             parser.AddParsedSubObject(nurseStationSel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -801,12 +802,12 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <img id=""imgAdvSearch"" src=""../img/ArrowDown.png"" style=""top: 8px;"" alt=""Advance Search""" & vbCrLf & "                        class=""NewButton"" title=""Click Here To Advan"" />" & vbCrLf & "                    "))
             searchVeri = Me.__BuildControlbtnSearchVeri()
             parser.AddParsedSubObject(searchVeri)
-            ' Offset 125219, 1239 characters long, ending at 126458 where the next range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(125219, 1239, True))
+            ' Offset 4430, 39 characters long, ending at 4469 where the next range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4430, 39, True))
             nurseStation = Me.__BuildControlDivNurseStation()
             parser.AddParsedSubObject(nurseStation)
-            ' Offset 126458 plus 679 gives 127137, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(126458, 679, True))
+            ' Offset 4469 plus 92 gives 4561, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4469, 92, True))
             patName = Me.__BuildControltxtPatName()
             parser.AddParsedSubObject(patName)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -836,8 +837,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             polNum = Me.__BuildControltxtPolNum()
             parser.AddParsedSubObject(polNum)
-            ' Offset 127137 plus 2959 gives 130096, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(127137, 2959, True))
+            ' Offset 4561 plus 368 gives 4929, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4561, 368, True))
             reason = Me.__BuildControltxtReason()
             parser.AddParsedSubObject(reason)
             ' Closes the td and tr opened in the resource chunk above. Table markup is split
@@ -845,8 +846,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        </td>" & vbCrLf & "                    </tr>" & vbCrLf & "                    <tr>" & vbCrLf & "                        <td colspan=""4"">" & vbCrLf & "                            <div style=""width: 50%; margin-left: 21%;"">" & vbCrLf & "                                "))
             applyToAll = Me.__BuildControlchkApplayToAllResutlSameBill()
             parser.AddParsedSubObject(applyToAll)
-            ' Offset 130096 plus 587 gives 130683, used at the end of this block.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(130096, 587, True))
+            ' Offset 4929 plus 284 gives 5213, used at the end of this block.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4929, 284, True))
             saveBlockprint = Me.__BuildControlbtnSaveBlockprint()
             parser.AddParsedSubObject(saveBlockprint)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -876,8 +877,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             btnHidden = Me.__BuildControlhidbtn()
             parser.AddParsedSubObject(btnHidden)
-            ' Offset 130683 plus 4352 gives 135035, which continues outside the panel.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(130683, 4352, True))
+            ' Offset 5213 plus 109 gives 5322, which continues outside the panel.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5213, 109, True))
         End Sub
 
         ''' <summary>
@@ -912,14 +913,14 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "        <div id=""divCancelReasonMaster"" class=""CancelReason"">" & vbCrLf & "            Cancel Reason" & vbCrLf & "            "))
             cancelReasonList = Me.__BuildControlddlCancelreason()
             parser.AddParsedSubObject(cancelReasonList)
-            ' Offset 135035, 432 characters long, ending at 135467, the last range used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(135035, 432, True))
+            ' Offset 5322, 31 characters long, ending at 5353, where the last range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5322, 31, True))
             loadMessage = Me.__BuildControldivLoadMessage()
             parser.AddParsedSubObject(loadMessage)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             updHomePanel = Me.__BuildControlUpdHome()
             parser.AddParsedSubObject(updHomePanel)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(135467, 559, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5353, 1, True))
         End Sub
 
         ''' <summary>
