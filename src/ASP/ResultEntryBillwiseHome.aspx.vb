@@ -79,9 +79,9 @@ Namespace ASP
         ''' </summary>
         Private Sub __RenderContent1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             ' The resource ranges are contiguous: each offset is the previous offset plus its
-            ' length. For example 0 + 2481 gives 2481 at the next call, and 2481 + 1775 gives
-            ' 4256, which is used further down. Changing one length shifts every later offset.
-            Me.WriteUTF8ResourceString(__w, 0, 2481, True)
+            ' length. For example 0 + 2529 gives 2529 at the next call, and 2529 + 1775 gives
+            ' 4304, which is used further down. Changing one length shifts every later offset.
+            Me.WriteUTF8ResourceString(__w, 0, 2529, True)
             ' DateTime.Today is the server's local date. MMM uses the current thread culture's
             ' month abbreviations, so the text depends on the culture set in InitializeCulture.
             __w.Write(DateTime.Today.ToString("dd MMM yyyy"))
@@ -92,9 +92,9 @@ Namespace ASP
             ' In a custom format, "/" is replaced by the culture's date separator. A culture using
             ' "-" or "." would write that instead of a slash.
             __w.Write(DateTime.Today.ToString("dd/MM/yyyy"))
-            ' Starts at 2481, where the first chunk ended, and runs 1775 characters up to offset
-            ' 4256.
-            Me.WriteUTF8ResourceString(__w, 2481, 1775, True)
+            ' Starts at 2529, where the first chunk ended, and runs 1775 characters up to offset
+            ' 4304.
+            Me.WriteUTF8ResourceString(__w, 2529, 1775, True)
         End Sub
 
         ''' <summary>
@@ -468,9 +468,9 @@ Namespace ASP
             Dim processSearch As HtmlInputButton
             Dim nsCode As HtmlInputHidden
             Dim parser As IParserAccessor = ctrl
-            ' Offset 4256, 174 characters long, ending at 4430 where the next range starts.
+            ' Offset 4304, 174 characters long, ending at 4478 where the next range starts.
             ' This resource text opens a span that the literal after hdnNSCode closes.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4256, 174, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4304, 174, True))
             nurseStationSel = Me.__BuildControldivNurseStationSel()
             parser.AddParsedSubObject(nurseStationSel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -802,12 +802,12 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <img id=""imgAdvSearch"" src=""../img/ArrowDown.png"" style=""top: 8px;"" alt=""Advance Search""" & vbCrLf & "                        class=""NewButton"" title=""Click Here To Advan"" />" & vbCrLf & "                    "))
             searchVeri = Me.__BuildControlbtnSearchVeri()
             parser.AddParsedSubObject(searchVeri)
-            ' Offset 4430, 39 characters long, ending at 4469 where the next range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4430, 39, True))
+            ' Offset 4478, 39 characters long, ending at 4517 where the next range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4478, 39, True))
             nurseStation = Me.__BuildControlDivNurseStation()
             parser.AddParsedSubObject(nurseStation)
-            ' Offset 4469 plus 92 gives 4561, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4469, 92, True))
+            ' Offset 4517 plus 92 gives 4609, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4517, 92, True))
             patName = Me.__BuildControltxtPatName()
             parser.AddParsedSubObject(patName)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -837,8 +837,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             polNum = Me.__BuildControltxtPolNum()
             parser.AddParsedSubObject(polNum)
-            ' Offset 4561 plus 368 gives 4929, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4561, 368, True))
+            ' Offset 4609 plus 369 gives 4978, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4609, 369, True))
             reason = Me.__BuildControltxtReason()
             parser.AddParsedSubObject(reason)
             ' Closes the td and tr opened in the resource chunk above. Table markup is split
@@ -846,8 +846,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        </td>" & vbCrLf & "                    </tr>" & vbCrLf & "                    <tr>" & vbCrLf & "                        <td colspan=""4"">" & vbCrLf & "                            <div style=""width: 50%; margin-left: 21%;"">" & vbCrLf & "                                "))
             applyToAll = Me.__BuildControlchkApplayToAllResutlSameBill()
             parser.AddParsedSubObject(applyToAll)
-            ' Offset 4929 plus 284 gives 5213, used at the end of this block.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4929, 284, True))
+            ' Offset 4978 plus 284 gives 5262, used at the end of this block.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4978, 284, True))
             saveBlockprint = Me.__BuildControlbtnSaveBlockprint()
             parser.AddParsedSubObject(saveBlockprint)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -877,8 +877,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             btnHidden = Me.__BuildControlhidbtn()
             parser.AddParsedSubObject(btnHidden)
-            ' Offset 5213 plus 109 gives 5322, which continues outside the panel.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5213, 109, True))
+            ' Offset 5262 plus 109 gives 5371, which continues outside the panel.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5262, 109, True))
         End Sub
 
         ''' <summary>
@@ -913,14 +913,14 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "        <div id=""divCancelReasonMaster"" class=""CancelReason"">" & vbCrLf & "            Cancel Reason" & vbCrLf & "            "))
             cancelReasonList = Me.__BuildControlddlCancelreason()
             parser.AddParsedSubObject(cancelReasonList)
-            ' Offset 5322, 31 characters long, ending at 5353, where the last range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5322, 31, True))
+            ' Offset 5371, 31 characters long, ending at 5402, where the last range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5371, 31, True))
             loadMessage = Me.__BuildControldivLoadMessage()
             parser.AddParsedSubObject(loadMessage)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             updHomePanel = Me.__BuildControlUpdHome()
             parser.AddParsedSubObject(updHomePanel)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5353, 1, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5402, 1, True))
         End Sub
 
         ''' <summary>
