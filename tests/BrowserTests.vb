@@ -91,10 +91,10 @@ Public Class BrowserTests
     Public Sub TypingInDoctorListsDoctorsAndAClickFillsTheBoxAndItsCode()
         Click("#imgAdvSearch")
         Type("#txtDoctor", "ab")
-        WaitFor("$('.AjaxList a').length == 2")
+        WaitFor("$('.AjaxList a').length == 2 && $('.AjaxList span').first().text() == 'ab'")
         Click(".AjaxList a[href*=D1]")
+        WaitFor("$('#hidDocCode').val() == 'D1'")
         Assert.Equal("Abraham Mathew", Script("return $('#txtDoctor').val();"))
-        Assert.Equal("D1", Script("return $('#hidDocCode').val();"))
         Assert.Equal(0, CInt(Script("return $('.AjaxList').length;")))
     End Sub
 
@@ -102,7 +102,7 @@ Public Class BrowserTests
     Public Sub ShowRefreshesThePageAndDrawsTheBillAgain()
         Type("#txtID", "B100")
         Click("#btnshow")
-        WaitFor("$('#DivContent').css('margin-top') != '60px' && $('#DivContent').text().indexOf('Lipid Profile') >= 0")
+        WaitFor("$('#DivContent').css('margin-top') != '120px' && $('#DivContent').text().indexOf('Lipid Profile') >= 0")
         Dim log As IEnumerable(Of Object) = CType(Command("/se/log", New With {.type = "browser"}), IEnumerable).Cast(Of Object)()
         Assert.DoesNotContain(log, Function(entry) CType(entry, Dictionary(Of String, Object))("source").ToString() = "javascript")
     End Sub

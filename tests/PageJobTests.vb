@@ -155,6 +155,16 @@ Public Class PageJobTests
     End Sub
 
     <Fact>
+    Public Sub PageMethodFailureIsLoggedAndAnswered()
+        _client.SignIn("H1")
+        Dim log As String = Path.Combine(PageHost.Root, "src", "Logs", "Log_" & Date.Today.ToString("yyyyMMdd") & ".txt")
+        Dim before As Integer = If(File.Exists(log), File.ReadAllText(log).Length, 0)
+        ' No pg_Code: DrawResult fails on reading it.
+        Assert.Equal("Failed to load ", _client.CallMethod("DrawResult", Params("BillNo", "B100", "SampNo", "")))
+        Assert.Contains("Method : DrawResult , Exception: ", File.ReadAllText(log).Substring(before))
+    End Sub
+
+    <Fact>
     Public Sub EmptyWhereFragmentListsAllOfTheHospitalsRowsAndAGivenOneNarrowsThem()
         _client.SignIn("H1")
         Dim all As String = _client.CallMethod("LoadAjax", Params("Type", "DOCTOR", "sFilter", ""))
