@@ -72,14 +72,13 @@ Public Class PageJobTests
         Dim result As String = _client.CallMethod("DrawResult", Params("pg_Code", "", "BillNo", "B100", "SampNo", ""))
         Assert.Contains("Main Procedure : </span>Lipid Profile", result)
         Assert.Contains("Main Procedure : </span>Complete Blood Count", result)
-        Assert.Contains(">Total Cholesterol", result)
+        Assert.Contains(">Total Cholesterol</td><td >Normal Value</td>", result)
         Assert.DoesNotContain("Other Bill Test", result)
         ' Within a main procedure, tests come in TGN_NO order.
         Assert.True(result.IndexOf(">Triglycerides") < result.IndexOf(">Total Cholesterol"))
     End Sub
 
     <Theory>
-    <InlineData("DOCTOR", "mat", "InsertDoctor('Abraham Mathew','D1');")>
     <InlineData("TEST", "lip", "InsertLabTest('Lipid Profile','P1');")>
     <InlineData("INSURANCE", "star", "InsertInsCompany('Star Health','I1','P');")>
     <InlineData("CUSTOMER", "acme", "InsertCustomer('Acme Corp','C1');")>
@@ -128,21 +127,17 @@ Public Class PageJobTests
     <Fact>
     Public Sub DrawResultFiltersSampleAndGroupsAndMarksTheRows()
         _client.SignIn("H1")
-        Dim sample As String = _client.CallMethod("DrawResult", Params("pg_Code", "BIO,HEM,", "BillNo", "B100", "SampNo", "S1"))
-        Assert.Contains(">Total Cholesterol", sample)
-        Assert.DoesNotContain("Triglycerides", sample)
+        Dim sample As String = _client.CallMethod("DrawResult", Params("pg_Code", "BIO,HEM,", "BillNo", "B100", "SampNo", "S2"))
+        Assert.DoesNotContain("Total Cholesterol", sample)
         Assert.DoesNotContain("Complete Blood Count", sample)
+        Assert.Contains("<td >Free Form</td>", sample)
+        Assert.Contains("<td title='Serum Triglycerides Measured By The Enzymatic Method Today'>Serum Triglycerides Measured By The Enzymatic Meth...</td>", sample)
+        Assert.Contains(">Triglycerides<img src='../LabResult/img/OutSideTest.png'", sample)
+        Assert.DoesNotContain("Lipid Profile<img", sample)
         Dim group As String = _client.CallMethod("DrawResult", Params("pg_Code", "HEM,", "BillNo", "B100", "SampNo", ""))
-        Assert.Contains("Complete Blood Count<img src='../LabResult/img/PartialRefund.png'", group)
         Assert.DoesNotContain("Lipid Profile", group)
-        Dim all As String = _client.CallMethod("DrawResult", Params("pg_Code", "", "BillNo", "B100", "SampNo", ""))
-        Assert.Contains("<td >Normal Value</td>", all)
-        Assert.Contains("<td >Free Form</td>", all)
-        Assert.Contains("<td ></td>", all)
-        Assert.DoesNotContain("Lipid Profile<img", all)
-        Assert.Contains("<td title='Serum Triglycerides Measured By The Enzymatic Method Today'>Serum Triglycerides Measured By The Enzymatic Meth...</td>", all)
-        Assert.Contains(">Triglycerides<img src='../LabResult/img/OutSideTest.png'", all)
-        Assert.Equal(1, Regex.Matches(all, "OutSideTest.png").Count)
+        Assert.Contains("Complete Blood Count<img src='../LabResult/img/PartialRefund.png'", group)
+        Assert.Contains("<td title='Haemoglobin'>Haemoglobin</td><td ></td>", group)
     End Sub
 
     <Fact>
@@ -172,7 +167,7 @@ Public Class PageJobTests
         Assert.Contains("'D2'", all)
         Assert.DoesNotContain("'D3'", all)
         Dim some As String = _client.CallMethod("LoadAjax", Params("Type", "DOCTOR", "sFilter", "sab"))
-        Assert.Contains("'D2'", some)
+        Assert.Contains("<a href=""javascript:InsertDoctor('Sabina Rao','D2');""><span style='color:red'>sab</span>ina Rao</a>", some)
         Assert.DoesNotContain("'D1'", some)
     End Sub
 End Class
