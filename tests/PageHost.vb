@@ -47,8 +47,10 @@ Public Class PageHost
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ' TERM, not Kill: the start command then stops the two servers that it started.
-        Run("kill", "-TERM " & _start.Id)
-        _start.WaitForExit()
+        If Not _start.HasExited Then
+            Run("kill", "-TERM " & _start.Id)
+            _start.WaitForExit()
+        End If
         Directory.Delete(_folder, True)
     End Sub
 End Class
