@@ -26,6 +26,7 @@ Public Class BrowserTests
                 Threading.Thread.Sleep(500)
             End Try
         Next
+        Command("/window/rect", New With {.width = 1280, .height = 900})
         Command("/url", New With {.url = "http://127.0.0.1:" & PageHost.Port & "/SignIn.aspx?HoCode=H1&UserCode=U1&UserName=Tester"})
     End Sub
 
@@ -90,6 +91,7 @@ Public Class BrowserTests
     <Fact>
     Public Sub TypingInDoctorListsDoctorsAndAClickFillsTheBoxAndItsCode()
         Click("#imgAdvSearch")
+        Click("#txtDoctor")
         Type("#txtDoctor", "ab")
         WaitFor("$('.AjaxList a').length == 2 && $('.AjaxList span').first().text() == 'ab'")
         Click(".AjaxList a[href*=D1]")

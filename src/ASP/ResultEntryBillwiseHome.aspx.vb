@@ -806,8 +806,8 @@ Namespace ASP
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4478, 39, True))
             nurseStation = Me.__BuildControlDivNurseStation()
             parser.AddParsedSubObject(nurseStation)
-            ' Offset 4517 plus 92 gives 4609, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4517, 92, True))
+            ' Offset 4517 plus 142 gives 4659, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4517, 142, True))
             patName = Me.__BuildControltxtPatName()
             parser.AddParsedSubObject(patName)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -837,8 +837,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             polNum = Me.__BuildControltxtPolNum()
             parser.AddParsedSubObject(polNum)
-            ' Offset 4609 plus 369 gives 4978, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4609, 369, True))
+            ' Offset 4659 plus 373 gives 5032, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4659, 373, True))
             reason = Me.__BuildControltxtReason()
             parser.AddParsedSubObject(reason)
             ' Closes the td and tr opened in the resource chunk above. Table markup is split
@@ -846,8 +846,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        </td>" & vbCrLf & "                    </tr>" & vbCrLf & "                    <tr>" & vbCrLf & "                        <td colspan=""4"">" & vbCrLf & "                            <div style=""width: 50%; margin-left: 21%;"">" & vbCrLf & "                                "))
             applyToAll = Me.__BuildControlchkApplayToAllResutlSameBill()
             parser.AddParsedSubObject(applyToAll)
-            ' Offset 4978 plus 284 gives 5262, used at the end of this block.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4978, 284, True))
+            ' Offset 5032 plus 284 gives 5316, used at the end of this block.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5032, 284, True))
             saveBlockprint = Me.__BuildControlbtnSaveBlockprint()
             parser.AddParsedSubObject(saveBlockprint)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -877,8 +877,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             btnHidden = Me.__BuildControlhidbtn()
             parser.AddParsedSubObject(btnHidden)
-            ' Offset 5262 plus 109 gives 5371, which continues outside the panel.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5262, 109, True))
+            ' Offset 5316 plus 109 gives 5425, which continues outside the panel.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5316, 109, True))
         End Sub
 
         ''' <summary>
@@ -913,14 +913,14 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "        <div id=""divCancelReasonMaster"" class=""CancelReason"">" & vbCrLf & "            Cancel Reason" & vbCrLf & "            "))
             cancelReasonList = Me.__BuildControlddlCancelreason()
             parser.AddParsedSubObject(cancelReasonList)
-            ' Offset 5371, 31 characters long, ending at 5402, where the last range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5371, 31, True))
+            ' Offset 5425, 31 characters long, ending at 5456, where the last range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5425, 31, True))
             loadMessage = Me.__BuildControldivLoadMessage()
             parser.AddParsedSubObject(loadMessage)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             updHomePanel = Me.__BuildControlUpdHome()
             parser.AddParsedSubObject(updHomePanel)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5402, 1, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5456, 1, True))
         End Sub
 
         ''' <summary>
