@@ -79,9 +79,9 @@ Namespace ASP
         ''' </summary>
         Private Sub __RenderContent1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
             ' The resource ranges are contiguous: each offset is the previous offset plus its
-            ' length. For example 0 + 2529 gives 2529 at the next call, and 2529 + 1775 gives
-            ' 4304, which is used further down. Changing one length shifts every later offset.
-            Me.WriteUTF8ResourceString(__w, 0, 2529, True)
+            ' length. For example 0 + 2614 gives 2614 at the next call, and 2614 + 1775 gives
+            ' 4389, which is used further down. Changing one length shifts every later offset.
+            Me.WriteUTF8ResourceString(__w, 0, 2614, True)
             ' DateTime.Today is the server's local date. MMM uses the current thread culture's
             ' month abbreviations, so the text depends on the culture set in InitializeCulture.
             __w.Write(DateTime.Today.ToString("dd MMM yyyy"))
@@ -92,9 +92,9 @@ Namespace ASP
             ' In a custom format, "/" is replaced by the culture's date separator. A culture using
             ' "-" or "." would write that instead of a slash.
             __w.Write(DateTime.Today.ToString("dd/MM/yyyy"))
-            ' Starts at 2529, where the first chunk ended, and runs 1775 characters up to offset
-            ' 4304.
-            Me.WriteUTF8ResourceString(__w, 2529, 1775, True)
+            ' Starts at 2614, where the first chunk ended, and runs 1775 characters up to offset
+            ' 4389.
+            Me.WriteUTF8ResourceString(__w, 2614, 1775, True)
         End Sub
 
         ''' <summary>
@@ -468,9 +468,9 @@ Namespace ASP
             Dim processSearch As HtmlInputButton
             Dim nsCode As HtmlInputHidden
             Dim parser As IParserAccessor = ctrl
-            ' Offset 4304, 174 characters long, ending at 4478 where the next range starts.
+            ' Offset 4389, 174 characters long, ending at 4563 where the next range starts.
             ' This resource text opens a span that the literal after hdnNSCode closes.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4304, 174, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4389, 174, True))
             nurseStationSel = Me.__BuildControldivNurseStationSel()
             parser.AddParsedSubObject(nurseStationSel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -802,12 +802,12 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <img id=""imgAdvSearch"" src=""../img/ArrowDown.png"" style=""top: 8px;"" alt=""Advance Search""" & vbCrLf & "                        class=""NewButton"" title=""Click Here To Advan"" />" & vbCrLf & "                    "))
             searchVeri = Me.__BuildControlbtnSearchVeri()
             parser.AddParsedSubObject(searchVeri)
-            ' Offset 4478, 39 characters long, ending at 4517 where the next range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4478, 39, True))
+            ' Offset 4563, 39 characters long, ending at 4602 where the next range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4563, 39, True))
             nurseStation = Me.__BuildControlDivNurseStation()
             parser.AddParsedSubObject(nurseStation)
-            ' Offset 4517 plus 142 gives 4659, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4517, 142, True))
+            ' Offset 4602 plus 142 gives 4744, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4602, 142, True))
             patName = Me.__BuildControltxtPatName()
             parser.AddParsedSubObject(patName)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -837,8 +837,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             polNum = Me.__BuildControltxtPolNum()
             parser.AddParsedSubObject(polNum)
-            ' Offset 4659 plus 373 gives 5032, the next offset used.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4659, 373, True))
+            ' Offset 4744 plus 373 gives 5117, the next offset used.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4744, 373, True))
             reason = Me.__BuildControltxtReason()
             parser.AddParsedSubObject(reason)
             ' Closes the td and tr opened in the resource chunk above. Table markup is split
@@ -846,8 +846,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        </td>" & vbCrLf & "                    </tr>" & vbCrLf & "                    <tr>" & vbCrLf & "                        <td colspan=""4"">" & vbCrLf & "                            <div style=""width: 50%; margin-left: 21%;"">" & vbCrLf & "                                "))
             applyToAll = Me.__BuildControlchkApplayToAllResutlSameBill()
             parser.AddParsedSubObject(applyToAll)
-            ' Offset 5032 plus 284 gives 5316, used at the end of this block.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5032, 284, True))
+            ' Offset 5117 plus 284 gives 5401, used at the end of this block.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5117, 284, True))
             saveBlockprint = Me.__BuildControlbtnSaveBlockprint()
             parser.AddParsedSubObject(saveBlockprint)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
@@ -877,8 +877,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
             btnHidden = Me.__BuildControlhidbtn()
             parser.AddParsedSubObject(btnHidden)
-            ' Offset 5316 plus 109 gives 5425, which continues outside the panel.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5316, 109, True))
+            ' Offset 5401 plus 109 gives 5510, which continues outside the panel.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5401, 109, True))
         End Sub
 
         ''' <summary>
@@ -913,14 +913,14 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "        </div>" & vbCrLf & "        <div id=""divCancelReasonMaster"" class=""CancelReason"">" & vbCrLf & "            Cancel Reason" & vbCrLf & "            "))
             cancelReasonList = Me.__BuildControlddlCancelreason()
             parser.AddParsedSubObject(cancelReasonList)
-            ' Offset 5425, 31 characters long, ending at 5456, where the last range starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5425, 31, True))
+            ' Offset 5510, 31 characters long, ending at 5541, where the last range starts.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5510, 31, True))
             loadMessage = Me.__BuildControldivLoadMessage()
             parser.AddParsedSubObject(loadMessage)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             updHomePanel = Me.__BuildControlUpdHome()
             parser.AddParsedSubObject(updHomePanel)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5456, 1, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5541, 1, True))
         End Sub
 
         ''' <summary>
