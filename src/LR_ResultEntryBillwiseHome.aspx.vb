@@ -120,7 +120,7 @@ Partial Class LR_ResultEntryBillwiseHome
 
             For Each dr As DataRow In dtPgParam.Select("", "PGC_DESC")
                 If hdnNSCode.Value <> "" Then
-                    If hdnNSCode.Value.Contains(dr("PG_CODE").ToString()) Then
+                    If hdnNSCode.Value.Split(","c).Contains(dr("PG_CODE").ToString()) Then
                         SelectedActive = " class='Active' "
                         CheckedCheckbox = " checked='checked' "
                         concatPg = concatPg & dr("PG_CODE") & ","
