@@ -251,7 +251,7 @@ Partial Class LR_ResultEntryBillwiseHome
                         End If
                         Dim stropen As String = ""
                         'TESTOUTSIDEREMARKS
-                        strResult.Append("<tr class='ContentClass'  " & stropen & " data-entered='" & row("TSC_ENTERED") & "'    data-Bmno='" & row("bm_no") & "' data-ptno='" & row("Pt_no") & "' data-TestDate='" & testDate & "'  data-BmdDate='" & CType(row("BMD_DATE"), Date).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "' data-pdcode='" & row("Pd_Code") & "' data-test='" & row("TSC_PDCODESUB") & "' data-type='" & row("PDC_REPTYPE") & "' data-bmccnt='" & row("BMC_CNT") & "' data-namemainproc='" & row("pdc_desc") & "' data-bmcslno='" & row("bmc_slno") & "' data-nametest='" & row("pdc_desc") & "'  data-remark='" & row("TESTOUTSIDEREMARKS") & "' >")
+                        strResult.Append("<tr class='ContentClass'  " & stropen & " data-entered='" & row("TSC_ENTERED") & "'    data-Bmno='" & row("bm_no") & "' data-ptno='" & row("Pt_no") & "' data-TestDate='" & testDate & "'  data-BmdDate='" & CType(row("BMD_DATE"), Date).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "' data-pdcode='" & row("Pd_Code") & "' data-test='" & row("TSC_PDCODESUB") & "' data-type='" & row("PDC_REPTYPE") & "' data-bmccnt='" & row("BMC_CNT") & "' data-namemainproc='" & HttpUtility.HtmlAttributeEncode(row("pdc_desc").ToString()) & "' data-bmcslno='" & row("bmc_slno") & "' data-nametest='" & HttpUtility.HtmlAttributeEncode(row("pdc_desc").ToString()) & "'  data-remark='" & HttpUtility.HtmlAttributeEncode(row("TESTOUTSIDEREMARKS").ToString()) & "' >")
                         Dim content As Object = row("Subprocedure")
                         Dim contenttitle As Object = row("Subprocedure")
                         If content.Trim.Length > 50 Then
@@ -262,13 +262,13 @@ Partial Class LR_ResultEntryBillwiseHome
                         Else
                             strResult.Append("<td>" & "" & "</td>")
                         End If
-                        strResult.Append("<td title='" & contenttitle & "'>" & content & "</td>")
+                        strResult.Append("<td title='" & HttpUtility.HtmlAttributeEncode(contenttitle.ToString()) & "'>" & content & "</td>")
                         Dim pdcdesc As Object = row("pdc_desc")
                         Dim pdcdesctitle As Object = row("pdc_desc")
                         If pdcdesc.Trim.Length > 50 Then
                             pdcdesc = Left(pdcdesc, 50).Trim & "..."
                         End If
-                        strResult.Append("<td title='" & pdcdesctitle & "'>" & pdcdesc & outsideTest & "</td>")
+                        strResult.Append("<td title='" & HttpUtility.HtmlAttributeEncode(pdcdesctitle.ToString()) & "'>" & pdcdesc & outsideTest & "</td>")
                         Dim pdc_reptype As String = ""
                         Dim val As String = ""
                         If Not IsDBNull(row("PDC_REPTYPE")) Then
@@ -323,7 +323,7 @@ Partial Class LR_ResultEntryBillwiseHome
 
                         strResult.Append("<td >" + val + "</td>")
 
-                        strResult.Append("<td><input type='button' style='height: 24px;margin-top: 0px;'  data-test='" & row("TSC_PDCODESUB") & "'  data-pgcode='" & row("pg_code") & "'  data-entered='" & row("TSC_ENTERED") & "' data-SmcSlno='" & row("smc_slno") & "'  data-Bmno='" & row("bm_no") & "' data-ptno='" & row("Pt_no") & "' data-TestDate='" & testDate & "'  data-BmdDate='" & CType(row("BMD_DATE"), Date).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "' data-pdcode='" & row("Pd_Code") & "' data-test='" & row("TSC_PDCODESUB") & "' data-type='" & row("PDC_REPTYPE") & "' data-bmccnt='" & row("BMC_CNT") & "' data-namemainproc='" & row("pdc_desc") & "' data-bmcslno='" & row("bmc_slno") & "' data-nametest='" & row("pdc_desc") & "' alt='Result Edit' class='btnresultEntry NewButton' value='Result' title='Enter Result'/></td>")
+                        strResult.Append("<td><input type='button' style='height: 24px;margin-top: 0px;'  data-test='" & row("TSC_PDCODESUB") & "'  data-pgcode='" & row("pg_code") & "'  data-entered='" & row("TSC_ENTERED") & "' data-SmcSlno='" & row("smc_slno") & "'  data-Bmno='" & row("bm_no") & "' data-ptno='" & row("Pt_no") & "' data-TestDate='" & testDate & "'  data-BmdDate='" & CType(row("BMD_DATE"), Date).ToString("dd/MM/yyyy hh:mm:ss tt", Globalization.CultureInfo.InvariantCulture) & "' data-pdcode='" & row("Pd_Code") & "' data-test='" & row("TSC_PDCODESUB") & "' data-type='" & row("PDC_REPTYPE") & "' data-bmccnt='" & row("BMC_CNT") & "' data-namemainproc='" & HttpUtility.HtmlAttributeEncode(row("pdc_desc").ToString()) & "' data-bmcslno='" & row("bmc_slno") & "' data-nametest='" & HttpUtility.HtmlAttributeEncode(row("pdc_desc").ToString()) & "' alt='Result Edit' class='btnresultEntry NewButton' value='Result' title='Enter Result'/></td>")
                         strResult.Append("</tr>")
                     Next
                 Next
@@ -366,7 +366,7 @@ Partial Class LR_ResultEntryBillwiseHome
                         resultString.AppendLine("<Ul>")
                     End If
                     For Each dr As DataRow In ResultTable.Rows
-                        resultString.AppendLine("<li><a href=""javascript:InsertDoctor('" & dr("DOC_NAME").ToString() & "','" & dr("DO_CODE") & "');"">" & Regex.Replace(dr("DOC_NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
+                        resultString.AppendLine("<li><a href=""javascript:InsertDoctor('" & HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(dr("DOC_NAME").ToString())) & "','" & dr("DO_CODE") & "');"">" & Regex.Replace(dr("DOC_NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
                     Next
                     If ResultTable.Rows.Count > 0 Then
                         resultString.AppendLine("</Ul>")
@@ -386,7 +386,7 @@ Partial Class LR_ResultEntryBillwiseHome
                     End If
                     For Each dr As DataRow In ResultTable.Rows
 
-                        resultString.AppendLine("<li><a href=""javascript:InsertLabTest('" & dr("PDC_DESC").ToString() & "','" & dr("pd_code") & "');"">" & Regex.Replace(dr("PDC_DESC").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
+                        resultString.AppendLine("<li><a href=""javascript:InsertLabTest('" & HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(dr("PDC_DESC").ToString())) & "','" & dr("pd_code") & "');"">" & Regex.Replace(dr("PDC_DESC").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
 
                     Next
                     If ResultTable.Rows.Count > 0 Then
@@ -403,7 +403,7 @@ Partial Class LR_ResultEntryBillwiseHome
                         resultString.AppendLine("<Ul>")
                     End If
                     For Each dr As DataRow In ResultTable.Rows
-                        resultString.AppendLine("<li><a href=""javascript:InsertInsCompany('" & dr("NAME").ToString() & "','" & dr("CODE") & "','" & dr("TYPE") & "');"">" & Regex.Replace(dr("NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
+                        resultString.AppendLine("<li><a href=""javascript:InsertInsCompany('" & HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(dr("NAME").ToString())) & "','" & dr("CODE") & "','" & dr("TYPE") & "');"">" & Regex.Replace(dr("NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
                     Next
                     If ResultTable.Rows.Count > 0 Then
                         resultString.AppendLine("</Ul>")
@@ -423,7 +423,7 @@ Partial Class LR_ResultEntryBillwiseHome
                     End If
                     For Each dr As DataRow In ResultTable.Rows
 
-                        resultString.AppendLine("<li><a href=""javascript:InsertCustomer('" & dr("CUC_NAME").ToString() & "','" & dr("CU_CODE") & "');"">" & Regex.Replace(dr("CUC_NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
+                        resultString.AppendLine("<li><a href=""javascript:InsertCustomer('" & HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(dr("CUC_NAME").ToString())) & "','" & dr("CU_CODE") & "');"">" & Regex.Replace(dr("CUC_NAME").ToString(), Regex.Escape(paramData("sFilter")), "<span style='color:red'>" + paramData("sFilter").ToString() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
 
                     Next
                     If ResultTable.Rows.Count > 0 Then
@@ -442,7 +442,7 @@ Partial Class LR_ResultEntryBillwiseHome
                     If techTable.Rows.Count > 0 Then
                         resultString.AppendLine("<Ul>")
                         For Each dr As DataRow In techTable.Rows
-                            resultString.AppendLine("<li><a href='javascript:void(0)' onclick=""javascript:InsertTechnicians('" & dr("LTC_DESC") & "','" & dr("LT_CODE") & "','" & paramData("ctrl") & "');"">" & Regex.Replace(dr("LTC_DESC").ToString(), Regex.Escape(paramData("sFilter").Trim()), "<span style='color:red'>" + paramData("sFilter").Trim() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
+                            resultString.AppendLine("<li><a href='javascript:void(0)' onclick=""javascript:InsertTechnicians('" & HttpUtility.HtmlAttributeEncode(HttpUtility.JavaScriptStringEncode(dr("LTC_DESC").ToString())) & "','" & dr("LT_CODE") & "','" & paramData("ctrl") & "');"">" & Regex.Replace(dr("LTC_DESC").ToString(), Regex.Escape(paramData("sFilter").Trim()), "<span style='color:red'>" + paramData("sFilter").Trim() + "</span>", RegexOptions.IgnoreCase) & "</a></li>")
                         Next
                         resultString.AppendLine("</Ul>")
                     Else

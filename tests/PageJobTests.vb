@@ -79,7 +79,7 @@ Public Class PageJobTests
     End Sub
 
     <Theory>
-    <InlineData("TEST", "lip", "InsertLabTest('Lipid Profile','P1');")>
+    <InlineData("TEST", "widal", "InsertLabTest('Widal\u0027s Test','P3');")>
     <InlineData("INSURANCE", "star", "InsertInsCompany('Star Health','I1','P');")>
     <InlineData("CUSTOMER", "acme", "InsertCustomer('Acme Corp','C1');")>
     <InlineData("TECHNICIAN", "tom", "InsertTechnicians('Tom Baker','T1','txtTech');")>
@@ -133,6 +133,7 @@ Public Class PageJobTests
         Assert.Contains("<td >Free Form</td>", sample)
         Assert.Contains("<td title='Serum Triglycerides Measured By The Enzymatic Method Today'>Serum Triglycerides Measured By The Enzymatic Meth...</td>", sample)
         Assert.Contains(">Triglycerides<img src='../LabResult/img/OutSideTest.png'", sample)
+        Assert.Contains("data-remark='Sent out, patient&#39;s copy kept'", sample)
         Assert.DoesNotContain("Lipid Profile<img", sample)
         Dim group As String = _client.CallMethod("DrawResult", Params("pg_Code", "HEM,", "BillNo", "B100", "SampNo", ""))
         Assert.DoesNotContain("Lipid Profile", group)
