@@ -73,10 +73,10 @@ Partial Class LR_ResultEntryBillwiseHome
     End Sub
 
     Private Sub FillCancelReason()
-        Dim objLabRsultBll As New LabResultBLL()
+        Dim objLabResultBLL As New LabResultBLL()
         Try
             Dim dtCancelReason As New DataTable
-            dtCancelReason = objLabRsultBll.GetLabCancelReasonMaster()
+            dtCancelReason = objLabResultBLL.GetLabCancelReasonMaster()
             If Not IsNothing(dtCancelReason) And dtCancelReason.Rows.Count > 0 Then
                 ddlCancelreason.DataSource = dtCancelReason
                 ddlCancelreason.DataValueField = "RS_CODE"
@@ -103,15 +103,15 @@ Partial Class LR_ResultEntryBillwiseHome
 
     Public Sub FillProcedures(Optional ByVal CalFrm As Char = "N"c)
         Dim dtPgParam As DataTable = New DataTable()
-        Dim objPrintReportHome As LabResultBLL
+        Dim objLabResultBLL As LabResultBLL
         Dim TabPgName = "", SelectedActive = "", CheckedCheckbox = "", strUL = "", strPGCode = "", strPgCheck As String = ""
         Dim prcsCount As Integer = 0, concatPg = ""
         dtPgParam.Clear()
-        objPrintReportHome = New LabResultBLL()
+        objLabResultBLL = New LabResultBLL()
         prcsCount = 0
         concatPg = ""
 
-        dtPgParam = objPrintReportHome.GetProcedureGroups(Request("Module"), Session("UserCode"))
+        dtPgParam = objLabResultBLL.GetProcedureGroups(Request("Module"), Session("UserCode"))
         If Not IsNothing(Session("PgCode")) Then
             hdnNSCode.Value = Session("PgCode")
         End If
@@ -361,7 +361,7 @@ Partial Class LR_ResultEntryBillwiseHome
                         strDesc = " upper( DOCTOR.DOC_NAME)  like '%" + paramData("sFilter").Trim.ToUpper.Replace("'", "''") + "%'"
                     End If
 
-                    ResultTable = labBLL.GetDocotrMulti(strDesc, HttpContext.Current.Session("HoCode"))
+                    ResultTable = labBLL.GetDoctorMulti(strDesc, HttpContext.Current.Session("HoCode"))
                     If ResultTable.Rows.Count > 0 Then
                         resultString.AppendLine("<Ul>")
                     End If

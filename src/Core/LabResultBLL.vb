@@ -78,7 +78,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>
         ''' The hospital's doctors that meet the condition on DOCTOR ("" for all).
         ''' </summary>
-        Public Function GetDocotrMulti(ByVal where As String, ByVal hoCode As String) As DataTable
+        Public Function GetDoctorMulti(ByVal where As String, ByVal hoCode As String) As DataTable
             Return GetDataTable("SELECT DOC_NAME, DO_CODE FROM DOCTOR WHERE DOCTOR.HO_CODE = @p0" & AndWhere(where) & " ORDER BY DOC_NAME", hoCode)
         End Function
 
