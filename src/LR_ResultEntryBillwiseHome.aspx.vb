@@ -22,7 +22,7 @@ Partial Class LR_ResultEntryBillwiseHome
             Dim objBLL As LabResultBLL = New LabResultBLL()
             Dim objLAB As LABParameterSettingDTO = New LABParameterSettingDTO()
             Dim backDays As Integer = objBLL.GetLabBackdaysParameter(Session("HoCode"))
-            txtFdate.Value = Date.Now.AddDays(0 - backDays).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+            txtFdate.Value = Date.Now.AddDays(-backDays).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
             txtTdate.Value = Date.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
             LoadClinic()
             FillcmbWiseSelection()
