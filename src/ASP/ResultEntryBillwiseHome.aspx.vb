@@ -135,7 +135,7 @@ Namespace ASP
         ''' update runs.
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control2(ByVal __ctrl As Control)
+        Private Sub __BuildControlLoadMessageTemplate(ByVal __ctrl As Control)
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "            <div class=""divNormalMessage"" style=""position: absolute; width: 95%;"">" & vbCrLf & "                Processing.. Please Wait..." & vbCrLf & "            </div>" & vbCrLf & "        "))
         End Sub
@@ -145,7 +145,7 @@ Namespace ASP
             Dim ctrl As UpdateProgress = New UpdateProgress()
             Me.divLoadMessage = ctrl
             ctrl.TemplateControl = Me
-            ctrl.ProgressTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control2))
+            ctrl.ProgressTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControlLoadMessageTemplate))
             ctrl.ID = "divLoadMessage"
             ' Must equal the UpdatePanel ID "UpdHome". The message appears only for asynchronous
             ' postbacks from that panel, so renaming either side alone stops it showing.
@@ -315,7 +315,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control4() As ListItem
+        Private Function __BuildControlTypeItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = ""
             item.Text = "--Type--"
@@ -323,7 +323,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control5() As ListItem
+        Private Function __BuildControlCashItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = "C"
             item.Text = "Cash"
@@ -331,7 +331,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control6() As ListItem
+        Private Function __BuildControlComplimentaryItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = "M"
             item.Text = "Complimentary"
@@ -339,7 +339,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control7() As ListItem
+        Private Function __BuildControlCreditItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = "R"
             item.Text = "Credit"
@@ -347,7 +347,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control8() As ListItem
+        Private Function __BuildControlInpatientItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = "I"
             item.Text = "Inpatient"
@@ -355,7 +355,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control9() As ListItem
+        Private Function __BuildControlOpCreditItem() As ListItem
             Dim item As ListItem = New ListItem()
             item.Value = "O"
             item.Text = "OP-Credit"
@@ -373,7 +373,7 @@ Namespace ASP
             ctrl.ID = "cmbType"
             CType(ctrl, IAttributeAccessor).SetAttribute("class", "Search")
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 7%; display: none;")
-            Dim typeItem As ListItem = Me.__BuildControl__control4()
+            Dim typeItem As ListItem = Me.__BuildControlTypeItem()
             Dim cashItem As ListItem
             Dim complimentaryItem As ListItem
             Dim creditItem As ListItem
@@ -381,15 +381,15 @@ Namespace ASP
             Dim opCreditItem As ListItem
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(typeItem)
-            cashItem = Me.__BuildControl__control5()
+            cashItem = Me.__BuildControlCashItem()
             parser.AddParsedSubObject(cashItem)
-            complimentaryItem = Me.__BuildControl__control6()
+            complimentaryItem = Me.__BuildControlComplimentaryItem()
             parser.AddParsedSubObject(complimentaryItem)
-            creditItem = Me.__BuildControl__control7()
+            creditItem = Me.__BuildControlCreditItem()
             parser.AddParsedSubObject(creditItem)
-            inpatientItem = Me.__BuildControl__control8()
+            inpatientItem = Me.__BuildControlInpatientItem()
             parser.AddParsedSubObject(inpatientItem)
-            opCreditItem = Me.__BuildControl__control9()
+            opCreditItem = Me.__BuildControlOpCreditItem()
             parser.AddParsedSubObject(opCreditItem)
             Return ctrl
         End Function
@@ -731,7 +731,7 @@ Namespace ASP
         ''' refreshes.
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control3(ByVal __ctrl As Control)
+        Private Sub __BuildControlUpdHomeTemplate(ByVal __ctrl As Control)
             Dim tempLoadHome As HtmlInputButton
             Dim clinic As HtmlSelect
             Dim searchVeri As WebControls.Image
@@ -889,7 +889,7 @@ Namespace ASP
             Dim ctrl As UpdatePanel = New UpdatePanel()
             Me.UpdHome = ctrl
             ctrl.TemplateControl = Me
-            ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control3))
+            ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControlUpdHomeTemplate))
             ctrl.ID = "UpdHome"
             Return ctrl
         End Function
